@@ -4,9 +4,11 @@ Option Explicit On
 Namespace E
 Public Class hostInf
     ''' <summary>
-    ''' Blocks until a single key press, then exits.
+    ''' Runs the About window as the program's window; once it is closed, blocks until a single
+    ''' key press, then exits.
     ''' </summary>
     Public Shared Sub Main()
+        Application.Run(New AboutBM())
         Console.ReadKey()
     End Sub
 End Class
