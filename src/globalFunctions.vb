@@ -11,14 +11,12 @@ Module globalFunctions
     ''' </summary>
     Public Function genDataFile(ByVal fileSizeKb As Int64, ByVal pathAndFileName As String) As Boolean
         Dim i As Int64 = 0
-        Dim tmpIterationForSerialize10 As Int64 = 0
         Dim ht As New Hashtable()
         Dim fs As FileStream
         Dim bf As BinaryFormatter
 
         ' The loop bound is inclusive, so 10 KB gives 121 entries.
-        tmpIterationForSerialize10 = fileSizeKb * 12
-        For i = 0 To tmpIterationForSerialize10
+        For i = 0 To fileSizeKb * 12
             ht.Add(i & "abcdefghijklmnopqrstuvwxyz1234567890", i & "abcdefghijklmnopqrstuvwxyz1234567890")
         Next
         ' An existing file at this path is overwritten. Opening sits outside the Try, so an open
